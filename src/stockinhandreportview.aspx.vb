@@ -17,6 +17,7 @@ Partial Class StockInHandReportView
         If Not IsPostBack Then
             GetHospitalDetails()
             uid = Request.QueryString("Uname")
+            Session("uName") = uid
             BindGrid()
         End If
         Dim sm1 As ScriptManager = ScriptManager.GetCurrent(Page)
@@ -214,7 +215,7 @@ Partial Class StockInHandReportView
                 objtable.Columns.Add("Expiry Dt")
                 objtable.Columns.Add("Purchase Price")
                 objtable.Columns.Add("Stock On Hand")
-                objtable.Columns.Add("Value (Rs.)")
+                objtable.Columns.Add("Value (Rs)")
                 objtable.Columns.Add("Mode")
 
                 Dim row(objtable.Columns.Count - 1) As String

@@ -14,6 +14,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class stockinhandreportview_aspx
         Inherits Global.StockInHandReportView
+        Implements System.Web.SessionState.IRequiresSessionState
 
         ''' <summary>
         ''' Sets the app-relative path that "~/" URLs and relative control URLs are resolved
