@@ -18,7 +18,7 @@ if [ "${1:-}" = stop ]; then stop; exit 0; fi
 
 missing=""
 for p in curl mono-complete mono-fastcgi-server4 nginx mariadb-server python3-aiosmtpd; do
-  dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"
+  dpkg-query -W -f '${Status}' "$p" 2>/dev/null | grep -q 'ok installed' || missing="$missing $p"
 done
 if [ -n "$missing" ]; then
   apt-get update
