@@ -40,6 +40,24 @@ Public Class MailAndCloseTests
     End Sub
 
     <Fact>
+    Public Sub MailFormChecksAddressListsAndBlankSubject()
+        Dim harness = Path.GetTempFileName()
+        File.WriteAllText(harness, Fetch("javascript/commonScript.js") & "
+var alerts = []; alert = function (m) { alerts.push(m); };
+function field(v) { return { value: v, focus: function () {} }; }
+console.log(JSON.stringify([
+  EmailValidation(field('a@x.test;b@x.test'), true), EmailValidation(field(''), false),
+  EmailValidation(field(''), true), EmailValidation(field('a@x.test;bad'), false),
+  checkBlank(field('  '), 'Mail Subject'), checkBlank(field('S'), 'Mail Subject'), alerts]));")
+        Dim node = Process.Start(New ProcessStartInfo("node", harness) With {.RedirectStandardOutput = True})
+        Dim output = node.StandardOutput.ReadToEnd()
+        node.WaitForExit()
+        File.Delete(harness)
+        Assert.StartsWith("[true,true,false,false,false,true,[", output)
+        Assert.Matches(""",""[^""]*\bbad\b[^""]*"",""[^""]*Mail Subject[^""]*""\]\]", output) ' the alerts name them
+    End Sub
+
+    <Fact>
     Public Sub CloseStepsTwoPagesBack()
         Dim response = PostBack(NewClient(), ReportUrl("All", "All", "N"), "imgbtnclose.x", "5", "imgbtnclose.y", "5")
         Assert.Contains("<script language='javascript'>history.go(-2);</script>", response.Content.ReadAsStringAsync().Result)
