@@ -41,8 +41,8 @@ nginx -p "$root/" -c "$root/stubs/host/nginx.conf"
 
 url="http://127.0.0.1:8080/StockInHandReportView.aspx?ItCode=All&OuCode=All&Includezero=N&Uname=admin"
 for _ in $(seq 120); do
-  curl -sf -o /dev/null "$url" && break
+  curl -sf -o /dev/null "$url" && { echo "Stock in hand report: $url"; exit 0; }
   sleep 1
 done
-curl -sf -o /dev/null "$url" || { echo "the host did not answer; see .run/host.log" >&2; exit 1; }
-echo "Stock in hand report: $url"
+echo "the host did not answer; see .run/host.log" >&2
+exit 1

@@ -11,7 +11,7 @@ Public Class MailAndCloseTests
             "btnSend", "Send", "txtTo", toField, "txtCc", ccField, "txtSubject", subject, "txtBody", "Typed body first")
         page = response.Content.ReadAsStringAsync().Result
         Return Directory.GetFiles(Path.Combine(Mailbox, "new")).Select(Function(f) File.ReadAllText(f)).
-            Where(Function(m) m.Contains("Subject: " & subject & vbLf) OrElse m.Contains("Subject: " & subject & vbCr)).ToList()
+            Where(Function(m) m.Contains("Subject: " & subject)).ToList()
     End Function
 
     <Fact>
