@@ -1,5 +1,6 @@
 ''' <summary>
-''' Error page that the report pages redirect to with the database's message in ViewString.
+''' Error page that the report pages redirect to with the failure's message in ViewString:
+''' the database's, the report's or a mail send's.
 ''' Page_Load is wired by name (AutoEventWireup), so it has no Handles clause.
 ''' </summary>
 Public Class ErrorForm

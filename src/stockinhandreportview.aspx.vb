@@ -197,7 +197,7 @@ Partial Class StockInHandReportView
 
             dsdata.Clear()
             dsdata = obj.DatasetFill("Tbl", sSql, erstring)
-            If erstring <> "" Then Exit Sub
+            If erstring <> "" Then Response.Redirect("ErrorForm.aspx?ViewString=" & Server.UrlEncode(erstring))
             If dsdata.Tables(0).Rows.Count = 0 Then
                 setalert("No Data Found ")
                 lblHeader.Text = ""
@@ -305,14 +305,14 @@ Partial Class StockInHandReportView
                     row(1) = IIf(IsDBNull(dsdata.Tables(0).Rows(intval).Item("batchno")) = True, "", dsdata.Tables(0).Rows(intval).Item("batchno"))
                     row(2) = "No"
                     row(3) = IIf(IsDBNull(dsdata.Tables(0).Rows(intval).Item("expdate")) = True, "", dsdata.Tables(0).Rows(intval).Item("expdate"))
-                    row(4) = IIf(IsDBNull(dsdata.Tables(0).Rows(intval).Item("Pur_Price")) = True, "", FormatNumber(CDbl(dsdata.Tables(0).Rows(intval).Item("Pur_Price")), 2, , , False))
-                    row(5) = IIf(IsDBNull(dsdata.Tables(0).Rows(intval).Item("Curr_Stk")) = True, "", FormatNumber(CDbl(dsdata.Tables(0).Rows(intval).Item("Curr_Stk")), 2, , , False))
-                    row(6) = IIf(IsDBNull(dsdata.Tables(0).Rows(intval).Item("Curr_Stk_Val")) = True, "", FormatNumber(CDbl(dsdata.Tables(0).Rows(intval).Item("Curr_Stk_Val")), 2, , , False))
+                    row(4) = If(IsDBNull(dsdata.Tables(0).Rows(intval).Item("Pur_Price")) = True, "", FormatNumber(CDbl(dsdata.Tables(0).Rows(intval).Item("Pur_Price")), 2, , , False))
+                    row(5) = If(IsDBNull(dsdata.Tables(0).Rows(intval).Item("Curr_Stk")) = True, "", FormatNumber(CDbl(dsdata.Tables(0).Rows(intval).Item("Curr_Stk")), 2, , , False))
+                    row(6) = If(IsDBNull(dsdata.Tables(0).Rows(intval).Item("Curr_Stk_Val")) = True, "", FormatNumber(CDbl(dsdata.Tables(0).Rows(intval).Item("Curr_Stk_Val")), 2, , , False))
                     objtable.Rows.Add(row)
                     Array.Clear(row, 0, row.Length)
 
                     GrandTotal1 = GrandTotal1 + dsdata.Tables(0).Rows(intval).Item("Curr_Stk")
-                    GrandTotal2 = GrandTotal2 + dsdata.Tables(0).Rows(intval).Item("Curr_Stk_Val")
+                    GrandTotal2 = GrandTotal2 + If(IsDBNull(dsdata.Tables(0).Rows(intval).Item("Curr_Stk_Val")), 0, dsdata.Tables(0).Rows(intval).Item("Curr_Stk_Val"))
                 Next intval
 
                 row(0) = "Itemwise Total"
@@ -380,7 +380,7 @@ Partial Class StockInHandReportView
             If erstring <> "" Then Response.Redirect("ErrorForm.aspx?ViewString=" & Server.UrlEncode(erstring))
             GetHospitalDetails()
         Catch ex As Exception
-
+            If Not TypeOf ex Is Threading.ThreadAbortException Then Response.Redirect("ErrorForm.aspx?ViewString=" & Server.UrlEncode(ex.Message))
         End Try
 
     End Sub
@@ -421,7 +421,7 @@ Partial Class StockInHandReportView
             Response.Clear()
             Response.Charset = ""
             Response.AddHeader("content-disposition", "attachment; filename=" & filename)
-            Response.ContentType = "application/word"
+            Response.ContentType = "application/vnd.ms-excel"
             sSql = "select hoc_name, hoc_add1||'-'||hoc_add2||'-'||hoc_add3 Address, hoc_phone from hospital"
             dshosp.Clear()
             dshosp = obj.DatasetFill("Hospital", sSql, erstring)
@@ -443,6 +443,7 @@ Partial Class StockInHandReportView
             If username <> "" Then Response.Write("<br><span style='color:Purple;'>Printed User : " & username & "</span>")
             Response.End()
         Catch ex As Exception
+            If Not TypeOf ex Is Threading.ThreadAbortException Then Response.Redirect("ErrorForm.aspx?ViewString=" & Server.UrlEncode(ex.Message))
         End Try
     End Sub
 
@@ -453,13 +454,13 @@ Partial Class StockInHandReportView
         Dim hosname, address, contact, filename, username As String
         Try
             username = CStr(Session("uName"))
-            filename = lblBanner.Text & ".docx"
+            filename = lblBanner.Text & ".doc"
             sw = New StringWriter
             hw = New HtmlTextWriter(sw)
             Response.Clear()
             Response.Charset = ""
             Response.AddHeader("content-disposition", "attachment; filename=" & filename)
-            Response.ContentType = "application/plain"
+            Response.ContentType = "application/msword"
             dshosp = New DataSet
             sSql = "select hoc_name, hoc_add1||'-'||hoc_add2||'-'||hoc_add3 Address, hoc_phone from hospital"
             dshosp.Clear()
@@ -482,6 +483,7 @@ Partial Class StockInHandReportView
             If username <> "" Then Response.Write("<br><span style='color:Purple;'>Printed User : " & username & "</span>")
             Response.End()
         Catch ex As Exception
+            If Not TypeOf ex Is Threading.ThreadAbortException Then Response.Redirect("ErrorForm.aspx?ViewString=" & Server.UrlEncode(ex.Message))
         End Try
     End Sub
 
@@ -519,6 +521,7 @@ Partial Class StockInHandReportView
 
         Dim l_objMailMessage As System.Net.Mail.MailMessage = New System.Net.Mail.MailMessage
 
+        Try
         addresses = Split(strTo, ";")
         cnt = addresses.Length
 
@@ -549,19 +552,19 @@ Partial Class StockInHandReportView
         Next
 
 
-        Try
-
             l_objMailMessage.Subject = strSubject
             l_objMailMessage.Body = strBody + htmlToSend
 
             l_objMailMessage.IsBodyHtml = True
             l_objMailMessage.Priority = Net.Mail.MailPriority.Normal
-            Dim smtp As New System.Net.Mail.SmtpClient
-
-            smtp.Send(l_objMailMessage)
+            Using smtp As New System.Net.Mail.SmtpClient
+                smtp.Send(l_objMailMessage)
+            End Using
 
         Catch ex As Exception
-
+            Response.Redirect("ErrorForm.aspx?ViewString=" & Server.UrlEncode(ex.Message))
+        Finally
+            l_objMailMessage.Dispose()
         End Try
 
     End Sub

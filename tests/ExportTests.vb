@@ -1,5 +1,4 @@
 Imports System.Net
-Imports MySqlConnector
 Imports Xunit
 
 Public Class ExportTests
@@ -14,7 +13,7 @@ Public Class ExportTests
         Dim body = response.Content.ReadAsStringAsync().Result
 
         Assert.Equal("attachment; filename=Stock In Hand Report .xls", Disposition(response))
-        Assert.Equal("application/word", response.Content.Headers.ContentType.MediaType)
+        Assert.Equal("application/vnd.ms-excel", response.Content.Headers.ContentType.MediaType)
         Assert.Contains("<b>Hilltop Test Hospital</b><br />Line One-Line Two-Line Three<br />555-0100", body)
         Assert.Contains("<b>Stock In Hand Report </b>", body)
         Dim rows = GridRows(body)
@@ -24,34 +23,31 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub WordExportNamesADocxFile()
+    Public Sub WordExportNamesADocFileOfWordsType()
         Dim response = PostBack(NewClient(), ReportUrl("All", "All", "N", "clerk7"), "imgbtnword.x", "5", "imgbtnword.y", "5")
 
-        Assert.Equal("attachment; filename=Stock In Hand Report .docx", Disposition(response))
-        Assert.Equal("application/plain", response.Content.Headers.ContentType.MediaType)
+        Assert.Equal("attachment; filename=Stock In Hand Report .doc", Disposition(response))
+        Assert.Equal("application/msword", response.Content.Headers.ContentType.MediaType)
         Assert.Contains("|S1|No|31/12/2092|1.50|20.00|30.00", GridRows(response.Content.ReadAsStringAsync().Result))
     End Sub
 
     <Fact>
     Public Sub FailingHospitalQueryLeadsToTheErrorPage()
-        Using db As New MySqlConnection(Database)
-            db.Open()
-            Call New MySqlCommand("RENAME TABLE hospital TO hospital_away", db).ExecuteNonQuery()
-            Try
-                Dim client = NewClient(followRedirects:=False)
-                Dim response = PostBack(client, ReportUrl("All", "All", "N"), "btnXls.x", "5", "btnXls.y", "5")
-                Assert.Equal(HttpStatusCode.Found, response.StatusCode)
-                Dim location = response.Headers.Location.OriginalString
-                Assert.Matches("^/?ErrorForm\.aspx\?ViewString=", location)
+        RunSql("RENAME TABLE hospital TO hospital_away")
+        Try
+            Dim client = NewClient(followRedirects:=False)
+            Dim response = PostBack(client, ReportUrl("All", "All", "N"), "btnXls.x", "5", "btnXls.y", "5")
+            Assert.Equal(HttpStatusCode.Found, response.StatusCode)
+            Dim location = response.Headers.Location.OriginalString
+            Assert.Matches("^/?ErrorForm\.aspx\?ViewString=", location)
 
-                Dim errorPage = client.GetStringAsync(location).Result
-                Dim message = "Table &#39;hospital.hospital&#39; doesn&#39;t exist"
-                Assert.Single(Text.RegularExpressions.Regex.Matches(errorPage, message))
+            Dim errorPage = client.GetStringAsync(location).Result
+            Dim message = "Table &#39;hospital.hospital&#39; doesn&#39;t exist"
+            Assert.Single(Text.RegularExpressions.Regex.Matches(errorPage, message))
 
-                Assert.Equal("Riverside Care Centre", LabelText(Fetch(ReportUrl("All", "All", "N")), "lblHotel"))
-            Finally
-                Call New MySqlCommand("RENAME TABLE hospital_away TO hospital", db).ExecuteNonQuery()
-            End Try
-        End Using
+            Assert.Equal("Riverside Care Centre", LabelText(Fetch(ReportUrl("All", "All", "N")), "lblHotel"))
+        Finally
+            RunSql("RENAME TABLE hospital_away TO hospital")
+        End Try
     End Sub
 End Class

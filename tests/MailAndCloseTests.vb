@@ -40,6 +40,13 @@ Public Class MailAndCloseTests
     End Sub
 
     <Fact>
+    Public Sub MalformedAddressGoesToTheErrorPageAndSendsNothing()
+        Dim page As String = Nothing
+        Assert.Empty(Send("ward.example.test", "", page))
+        Assert.Matches("<title>Error</title></head><body>[^<]*e-mail address", page)
+    End Sub
+
+    <Fact>
     Public Sub MailFormChecksAddressListsAndBlankSubject()
         Dim harness = Path.GetTempFileName()
         File.WriteAllText(harness, Fetch("javascript/commonScript.js") & "

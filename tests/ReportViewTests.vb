@@ -32,6 +32,23 @@ Public Class ReportViewTests
     End Sub
 
     <Fact>
+    Public Sub BatchWithoutPurchaseRateShowsBlankPriceAndValue()
+        RunSql("INSERT INTO PSTMEDSTOCK VALUES ('ST1', 'I3', 'N1', DATE '2093-03-31', NULL, 6.00, 5)")
+        Try
+            Assert.Equal({
+                "Item|Batch No|Con Flag|Expiry Dt|Purchase Price|Stock On Hand|Value (Rs.)",
+                "Store :    Beta Store",
+                "Zero Stock Item",
+                "|N1|No|31/03/2093||5.00|",
+                "Itemwise Total|0.00",
+                "Store Wise Total Value|0.00",
+                "*** Grand Total ***|0.00"}, GridRows(Fetch(ReportUrl("I3", "ST1", "N"))))
+        Finally
+            RunSql("DELETE FROM PSTMEDSTOCK WHERE ITC_BATCHNO = 'N1'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ItemAndStoreCodesEachNarrowTheRows()
         Dim item = GridRows(Fetch(ReportUrl("I2", "All", "N")))
         Assert.Contains("|S1|No|31/12/2092|1.50|20.00|30.00", item)

@@ -1,9 +1,10 @@
 Imports System.Net
 Imports System.Net.Http
 Imports System.Text.RegularExpressions
+Imports MySqlConnector
 Imports Xunit
 
-' The error-path test renames a table that every other test reads.
+' Two tests change tables (the error path renames one, the purchase-rate case adds a row) that every other test reads.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
@@ -42,6 +43,14 @@ Public Module Served
         Next
         Return client.PostAsync(url, New FormUrlEncodedContent(fields)).Result
     End Function
+
+    ''' <summary>Runs one statement on the database the page reads.</summary>
+    Public Sub RunSql(statement As String)
+        Using db As New MySqlConnection(Database)
+            db.Open()
+            Call New MySqlCommand(statement, db).ExecuteNonQuery()
+        End Using
+    End Sub
 
     ''' <summary>The text of the span a Label renders.</summary>
     Public Function LabelText(html As String, id As String) As String
