@@ -254,21 +254,21 @@ Partial Class StockInHandReportView
                     Else
                         If outlet <> outlet_old Then
                             row(0) = "Itemwise Total"
-                            row(5) = FormatNumber(CDbl(GrandTotal1), 2, , , False)
-                            row(6) = FormatNumber(CDbl(GrandTotal2), 2, , , False)
+                            row(5) = FormatNumber(GrandTotal1, 2, , , False)
+                            row(6) = FormatNumber(GrandTotal2, 2, , , False)
                             row(7) = "S"
-                            StoreTotal1 = CDbl(StoreTotal1) + CDbl(CDbl(GrandTotal1))
-                            StoreTotal2 = CDbl(StoreTotal2) + CDbl(CDbl(GrandTotal2))
+                            StoreTotal1 = StoreTotal1 + GrandTotal1
+                            StoreTotal2 = StoreTotal2 + GrandTotal2
                             GrandTotal1 = 0
                             GrandTotal2 = 0
                             objtable.Rows.Add(row)
                             Array.Clear(row, 0, row.Length)
 
                             row(0) = "Store Wise Total Value"
-                            row(6) = FormatNumber(CDbl(StoreTotal2), 2, , , False)
+                            row(6) = FormatNumber(StoreTotal2, 2, , , False)
                             row(7) = "H"
-                            OverallTotal1 = CDbl(OverallTotal1) + CDbl(CDbl(StoreTotal1))
-                            OverallTotal2 = CDbl(OverallTotal2) + CDbl(CDbl(StoreTotal2))
+                            OverallTotal1 = OverallTotal1 + StoreTotal1
+                            OverallTotal2 = OverallTotal2 + StoreTotal2
                             StoreTotal1 = 0
                             StoreTotal2 = 0
                             objtable.Rows.Add(row)
@@ -286,11 +286,11 @@ Partial Class StockInHandReportView
                         ElseIf itm_desc <> ITC_DESC_old Then
 
                             row(0) = "Itemwise Total"
-                            row(5) = FormatNumber(CDbl(GrandTotal1), 2, , , False)
-                            row(6) = FormatNumber(CDbl(GrandTotal2), 2, , , False)
+                            row(5) = FormatNumber(GrandTotal1, 2, , , False)
+                            row(6) = FormatNumber(GrandTotal2, 2, , , False)
                             row(7) = "S"
-                            StoreTotal1 = CDbl(StoreTotal1) + CDbl(CDbl(GrandTotal1))
-                            StoreTotal2 = CDbl(StoreTotal2) + CDbl(CDbl(GrandTotal2))
+                            StoreTotal1 = StoreTotal1 + GrandTotal1
+                            StoreTotal2 = StoreTotal2 + GrandTotal2
                             GrandTotal1 = 0
                             GrandTotal2 = 0
                             objtable.Rows.Add(row)
@@ -316,28 +316,28 @@ Partial Class StockInHandReportView
                 Next intval
 
                 row(0) = "Itemwise Total"
-                row(5) = FormatNumber(CDbl(GrandTotal1), 2, , , False)
-                row(6) = FormatNumber(CDbl(GrandTotal2), 2, , , False)
+                row(5) = FormatNumber(GrandTotal1, 2, , , False)
+                row(6) = FormatNumber(GrandTotal2, 2, , , False)
                 row(7) = "S"
-                StoreTotal1 = CDbl(StoreTotal1) + CDbl(CDbl(GrandTotal1))
-                StoreTotal2 = CDbl(StoreTotal2) + CDbl(CDbl(GrandTotal2))
+                StoreTotal1 = StoreTotal1 + GrandTotal1
+                StoreTotal2 = StoreTotal2 + GrandTotal2
                 GrandTotal1 = 0
                 GrandTotal2 = 0
                 objtable.Rows.Add(row)
                 Array.Clear(row, 0, row.Length)
 
                 row(0) = "Store Wise Total Value"
-                row(6) = FormatNumber(CDbl(StoreTotal2), 2, , , False)
+                row(6) = FormatNumber(StoreTotal2, 2, , , False)
                 row(7) = "H"
-                OverallTotal1 = CDbl(OverallTotal1) + CDbl(CDbl(StoreTotal1))
-                OverallTotal2 = CDbl(OverallTotal2) + CDbl(CDbl(StoreTotal2))
+                OverallTotal1 = OverallTotal1 + StoreTotal1
+                OverallTotal2 = OverallTotal2 + StoreTotal2
                 StoreTotal1 = 0
                 StoreTotal2 = 0
                 objtable.Rows.Add(row)
                 Array.Clear(row, 0, row.Length)
 
                 row(0) = " *** Grand Total *** "
-                row(6) = FormatNumber(CDbl(OverallTotal2), 2, , , False)
+                row(6) = FormatNumber(OverallTotal2, 2, , , False)
                 row(7) = "H"
                 objtable.Rows.Add(row)
                 Array.Clear(row, 0, row.Length)
