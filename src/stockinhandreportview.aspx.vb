@@ -384,8 +384,8 @@ Partial Class StockInHandReportView
         End Try
 
     End Sub
-    Function setalert(ByVal control As String) As Boolean
-        ScriptManager.RegisterClientScriptBlock(Me.Page, Me.GetType, "setalert", ("<script language='javascript'>alert('" + (control + ("');</script>"))), False)
+    Function setalert(ByVal message As String) As Boolean
+        ScriptManager.RegisterClientScriptBlock(Me.Page, Me.GetType, "setalert", "<script language='javascript'>alert('" + message + "');</script>", False)
         Return True
     End Function
     Private Function GetHospitalDetails() As Boolean
