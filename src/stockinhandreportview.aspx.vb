@@ -20,9 +20,8 @@ Partial Class StockInHandReportView
             Session("uName") = uid
             BindGrid()
         End If
-        Dim sm1 As ScriptManager = ScriptManager.GetCurrent(Page)
-        sm1.RegisterPostBackControl(btnXls)
         Dim sm As ScriptManager = ScriptManager.GetCurrent(Page)
+        sm.RegisterPostBackControl(btnXls)
         sm.RegisterPostBackControl(imgbtnword)
     End Sub
 
